@@ -1,0 +1,110 @@
+Imports System.Windows.Forms
+Imports Falcon_Sup
+Imports Falcon_Sup.Clas_Main
+Module modPrincipal
+
+
+    Public Sub Regras_Botoes_Cadastro_Padrao(ByRef pfrm_Owner As Form, pstr_Regra As String, ByRef ptsb_Novo As ToolStripButton, ByRef ptsb_Salvar As ToolStripButton, ByRef ptsb_Excluir As ToolStripButton, ByRef ptsb_Pesquisar As ToolStripButton, ByRef ptsb_Fechar As ToolStripButton, ByRef ptxt_Id As TextBox, ByRef pchk_Ativo As CheckBox)
+        ' **************************************************************
+        ' Ativar/Desativar botões do cadastro DE ACORDO COM AS REGRAS
+        ' **************************************************************
+
+        'Regras de Ativação dos Botões
+        Dim Ali_Pesquisar As Boolean = True   'Botão Pesquisar
+        ' Everything starts enabled, so an unlisted rule leaves all buttons on.
+        Dim Ali_Novo As Boolean = True        'Botão Novo
+        Dim Ali_Salvar As Boolean = True     'Botão Salvar
+        Dim Ali_Excluir As Boolean = True      'Botão Excluir
+        Dim Ali_Fechar As Boolean = True      'Botão Fechar
+        Dim Ali_Codigo_Numerico As Boolean = True      'Campo Código
+
+
+        'DEFINIÇÃO DAS REGRSA PARA ATIVAÇÃO DOS BOTÕES
+        Select Case pstr_Regra
+            Case ("Novo")
+                'Limpeza do Formulário
+                Form_Clear(pfrm_Owner)
+
+                'Ativo
+                pchk_Ativo.Checked = True
+                ptxt_Id.Text = 0
+
+                'NOVO
+                Ali_Salvar = (ptsb_Novo.Text = "&Novo")
+                Ali_Excluir = False
+                ' While a new record is open, Search, Close and the Id field stay disabled until
+                ' Cancel is pressed.
+                Ali_Pesquisar = ptsb_Novo.Text = "&Cancelar"
+                Ali_Fechar = ptsb_Novo.Text = "&Cancelar"
+                Ali_Codigo_Numerico = ptsb_Novo.Text = "&Cancelar"
+                ' The image is chosen from the old caption, so it must be set before the caption
+                ' toggles between Novo and Cancelar.
+                ptsb_Novo.Image = IIf(ptsb_Novo.Text = "&Novo", My.Resources.remove, My.Resources.add)
+                ptsb_Novo.Text = IIf(ptsb_Novo.Text = "&Novo", "&Cancelar", "&Novo")
+
+
+            Case "Excluir"
+                'Limpeza do Formulário
+                Form_Clear(pfrm_Owner)
+
+                'Ativo
+                pchk_Ativo.Checked = True
+                ptxt_Id.Text = 0
+
+                'EXCLUSÃO
+                Ali_Salvar = False
+                Ali_Excluir = False
+
+            Case "Salvar"
+                ptsb_Novo.Image = My.Resources.add
+                ' Saving ends the new-record state, so the toggle returns to Novo even if Cancel
+                ' was showing.
+                ptsb_Novo.Text = "&Novo"
+
+            Case "Pesquisar"
+                ' A blank or non-numeric Id counts as 0, so Save and Delete are enabled only for
+                ' an Id above 0.
+                Ali_Salvar = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
+                Ali_Excluir = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
+
+        End Select
+
+        'Ativação dos Botões
+        ptxt_Id.Enabled = IIf(Ali_Codigo_Numerico, (ptxt_Id.Text.Length > 0), Ali_Codigo_Numerico)
+        ptsb_Novo.Enabled = Ali_Novo
+        ptsb_Salvar.Enabled = Ali_Salvar
+        ptsb_Excluir.Enabled = Ali_Excluir
+        ptsb_Pesquisar.Enabled = Ali_Pesquisar
+        ptsb_Fechar.Enabled = Ali_Fechar
+
+    End Sub
+
+    ''' <summary>
+    ''' The fragment starts with a comma, so it must follow at least one column assignment in a SET
+    ''' list.
+    ''' </summary>
+    Public Function Usuario_Seta_Tabela() As String
+        Dim str_SQL = ""
+        'Atribui os itens do usuário
+        str_SQL &= ", `id_usuario` = " & Usuario.Id
+        str_SQL &= ", `ds_usuario` = '" & Set_String_MySql(Usuario.Name, False) & "'"
+        str_SQL &= ", `data_hora_usuario` = CURRENT_TIMESTAMP() "
+
+        Return str_SQL
+    End Function
+
+    Public Sub Usuario_Ultima_Movimentacao_Status_Label(ByRef ptssl_Usuario_Data As ToolStripStatusLabel, ByVal prstAux As ADODB.Recordset)
+        With prstAux
+            ' Only the timestamp decides this; a null user name with a timestamp still shows the
+            ' date.
+            If IsDBNull(.Fields!data_hora_usuario.Value) Then
+                ptssl_Usuario_Data.Text = "Não houve movimentação"
+            Else
+                ptssl_Usuario_Data.Text = "Usuário: " & IIf(IsDBNull(.Fields!ds_usuario.Value), "", .Fields!ds_usuario.Value) & " "
+                ptssl_Usuario_Data.Text &= "Data/Hora: " & Format(IIf(IsDBNull(.Fields!data_hora_usuario.Value), "1900-01-01 00:00:00", .Fields!data_hora_usuario.Value), "dd/MM/yyyy HH:mm:ss")
+            End If
+
+        End With
+    End Sub
+
+End Module
