@@ -3,6 +3,25 @@ Imports Falcon_Sup
 Imports Falcon_Sup.Clas_Main
 Module modPrincipal
 
+    ''' <summary>
+    ''' O início do sistema.
+    ''' </summary>
+    Public Sub Main()
+        Application.EnableVisualStyles()
+        Application.Run(Iniciar())
+    End Sub
+
+    ''' <summary>
+    ''' Abre a conexão com o banco pela cadeia das configurações (App.config), preenche o usuário
+    ''' corrente e devolve a janela principal.
+    ''' </summary>
+    Public Function Iniciar() As Form
+        Clas_MySQL.Adodb_Connection.Open(System.Configuration.ConfigurationManager.ConnectionStrings("Falcon_Pat").ConnectionString)
+        ' Sem login aqui: o usuário é o do sistema operacional (Id fica 0).
+        Usuario.Name = Environment.UserName
+        Return New frm_Principal
+    End Function
+
 
     Public Sub Regras_Botoes_Cadastro_Padrao(ByRef pfrm_Owner As Form, pstr_Regra As String, ByRef ptsb_Novo As ToolStripButton, ByRef ptsb_Salvar As ToolStripButton, ByRef ptsb_Excluir As ToolStripButton, ByRef ptsb_Pesquisar As ToolStripButton, ByRef ptsb_Fechar As ToolStripButton, ByRef ptxt_Id As TextBox, ByRef pchk_Ativo As CheckBox)
         ' **************************************************************
