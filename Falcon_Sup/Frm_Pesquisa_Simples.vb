@@ -73,8 +73,9 @@ Public Class Frm_Pesquisa_Simples
         Next
     End Sub
 
-    Private Sub dgv_Pesquisa_DoubleClick(sender As Object, e As EventArgs) Handles dgv_Pesquisa.DoubleClick
-        Escolher()
+    Private Sub dgv_Pesquisa_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgv_Pesquisa.CellDoubleClick
+        ' Só uma linha; o duplo clique no cabeçalho não escolhe.
+        If e.RowIndex >= 0 Then Escolher()
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
