@@ -7,6 +7,39 @@ Imports System.Reflection
 ''' as respostas às janelas modais.
 ''' </summary>
 Module Tela
+    Private ReadOnly iFila As New Concurrent.BlockingCollection(Of Action)
+    Private iThread As Threading.Thread
+
+    ''' <summary>
+    ''' Roda pAcao na única thread que tem todas as janelas dos testes, como o programa tem uma só,
+    ''' e espera o fim; a falha volta a quem chamou.
+    ''' </summary>
+    Sub Na_Tela(pAcao As Action)
+        If iThread Is Nothing Then
+            iThread = New Threading.Thread(Sub()
+                                               For Each lAcao In iFila.GetConsumingEnumerable
+                                                   lAcao()
+                                               Next
+                                           End Sub) With {.IsBackground = True}
+            iThread.SetApartmentState(Threading.ApartmentState.STA)
+            iThread.Start()
+        End If
+        Dim lErro As Exception = Nothing
+        Using lFim As New Threading.ManualResetEventSlim
+            iFila.Add(Sub()
+                          Try
+                              pAcao()
+                          Catch ex As Exception
+                              lErro = ex
+                          Finally
+                              lFim.Set()
+                          End Try
+                      End Sub)
+            lFim.Wait()
+        End Using
+        If lErro IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(lErro).Throw()
+    End Sub
+
     Private iPrincipal As frm_Principal
 
     ''' <summary>
@@ -14,12 +47,21 @@ Module Tela
     ''' início do sistema abriu.
     ''' </summary>
     Function Principal() As frm_Principal
-        If iPrincipal Is Nothing Then modPrincipal.Iniciar() Else iPrincipal.Close()
+        Dim lAnterior As frm_Principal = iPrincipal
+        If lAnterior Is Nothing Then modPrincipal.Iniciar()
+        ' A janela nova toma o foco das telas do teste anterior antes de elas fecharem: o foco que
+        ' perdem, e a pesquisa que isso faz, chega com as linhas ainda lá.
+        iPrincipal = New frm_Principal
+        iPrincipal.Show()
+        lAnterior?.Close()
+        Dim lAte As Date = Now.AddMilliseconds(300)
+        Do While Now < lAte
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
         For Each lTabela In {"tipo_bem", "tuc", "tensao", "fases", "material"}
             Clas_MySQL.Adodb_Connection.Execute("DELETE FROM mcpse_nss." & lTabela)
         Next
-        iPrincipal = New frm_Principal
-        iPrincipal.Show()
         Return iPrincipal
     End Function
 
