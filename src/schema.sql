@@ -39,35 +39,10 @@ CREATE TABLE IF NOT EXISTS tipo_bem (
   CONSTRAINT fk_tipo_bem_tuc FOREIGN KEY (id_tuc) REFERENCES tuc (id)
 ) ENGINE=InnoDB COMMENT='Tipo do Bem';
 
-CREATE TABLE IF NOT EXISTS tensao (
-  id INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-  id_aneel VARCHAR(20) NOT NULL,
-  descricao VARCHAR(255) NOT NULL,
-  dt_cadastro DATETIME NULL,
-  ativo TINYINT(1) NOT NULL DEFAULT 1,
-  id_usuario INT NULL,
-  ds_usuario VARCHAR(100) NULL,
-  data_hora_usuario DATETIME NULL
-) ENGINE=InnoDB COMMENT='Tensão';
-
-CREATE TABLE IF NOT EXISTS fases (
-  id INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-  id_aneel VARCHAR(20) NOT NULL,
-  descricao VARCHAR(255) NOT NULL,
-  dt_cadastro DATETIME NULL,
-  ativo TINYINT(1) NOT NULL DEFAULT 1,
-  id_usuario INT NULL,
-  ds_usuario VARCHAR(100) NULL,
-  data_hora_usuario DATETIME NULL
-) ENGINE=InnoDB COMMENT='Número de Fases';
-
-CREATE TABLE IF NOT EXISTS material (
-  id INT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-  id_aneel VARCHAR(20) NOT NULL,
-  descricao VARCHAR(255) NOT NULL,
-  dt_cadastro DATETIME NULL,
-  ativo TINYINT(1) NOT NULL DEFAULT 1,
-  id_usuario INT NULL,
-  ds_usuario VARCHAR(100) NULL,
-  data_hora_usuario DATETIME NULL
-) ENGINE=InnoDB COMMENT='Material';
+-- Tabelas de atributos: as colunas base da tuc, cada uma com o seu comentário.
+CREATE TABLE IF NOT EXISTS tensao LIKE tuc;
+ALTER TABLE tensao COMMENT='Tensão';
+CREATE TABLE IF NOT EXISTS fases LIKE tuc;
+ALTER TABLE fases COMMENT='Número de Fases';
+CREATE TABLE IF NOT EXISTS material LIKE tuc;
+ALTER TABLE material COMMENT='Material';

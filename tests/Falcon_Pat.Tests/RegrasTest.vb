@@ -45,8 +45,8 @@ Public Class RegrasTest
     Public Sub Em_Uso_Segue_As_Chaves_Estrangeiras()
         Tela.Na_Tela(Sub()
             Tela.Principal()
-            Dim lUsada = Tela.Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao) VALUES ('U', 'Usada')")
-            Dim lLivre = Tela.Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao) VALUES ('L', 'Livre')")
+            Dim lUsada = Tela.Tuc("U", "Usada")
+            Dim lLivre = Tela.Tuc("L", "Livre")
             Dim lBem = Tela.Inserir("INSERT INTO mcpse_nss.tipo_bem (id_aneel, descricao, id_tuc, id_aneel_tuc, ds_tuc) VALUES ('B', 'Bem', " & lUsada & ", 'U', 'Usada')")
 
             Assert.True(Clas_Main.Verifica_Registro_Em_Uso("mcpse_nss", "tuc", lUsada, Nothing))
@@ -61,7 +61,7 @@ Public Class RegrasTest
     Public Sub Aspas_Gravam_Como_Digitadas_E_Filtram_Como_Texto()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_TUC)(Function(p) p.mnu_Cadastro_TUC)
-            Tela.Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao) VALUES ('P', 'Poste')")
+            Tela.Tuc("P", "Poste")
             lTela.tsb_Novo.PerformClick()
             lTela.txt_Id_Aneel.Text = "d'"
             lTela.txt_Descricao.Text = "Caixa d'Água \ 50%"

@@ -134,6 +134,11 @@ Module Tela
         Return CInt(Valor("SELECT LAST_INSERT_ID()"))
     End Function
 
+    ''' <summary>Grava uma TUC direto no banco e devolve o seu id.</summary>
+    Function Tuc(pCodigo As String, pDescricao As String, Optional pAtivo As Integer = 1) As Integer
+        Return Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao, ativo) VALUES ('" & pCodigo & "', '" & pDescricao & "', " & pAtivo & ")")
+    End Function
+
     ''' <summary>Escolhe a linha pLinha da pesquisa aberta por pDono, com um duplo clique.</summary>
     Sub Escolher(pDono As Form, pLinha As Integer)
         Dim lGrid As DataGridView = Aberto(Of Frm_Pesquisa_Simples)(pDono).Controls.OfType(Of DataGridView).Single

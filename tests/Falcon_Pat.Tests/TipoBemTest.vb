@@ -1,9 +1,5 @@
 Public Class TipoBemTest
 
-    Private Function Tuc(pCodigo As String, pDescricao As String) As Integer
-        Return Tela.Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao) VALUES ('" & pCodigo & "', '" & pDescricao & "')")
-    End Function
-
     Private Function Caixas_Tuc(pTela As frm_Cadastro_Tipo_Bem) As String()
         Return {pTela.txt_Id_Tuc.Text, pTela.txt_Id_Aneel_Tuc.Text, pTela.txt_Ds_Tuc.Text}
     End Function
@@ -12,7 +8,7 @@ Public Class TipoBemTest
     Public Sub J8_Novo_Editar_Localizar_E_Excluir_Tipo_Do_Bem()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_Tipo_Bem)(Function(p) p.mnu_Cadastro_Tipo_Bem)
-            Dim lTuc = Tuc("T1", "Poste")
+            Dim lTuc = Tela.Tuc("T1", "Poste")
 
             lTela.tsb_Novo.PerformClick()
             lTela.txt_Id_Aneel.Text = "tb"
@@ -42,8 +38,8 @@ Public Class TipoBemTest
     Public Sub J9_Tuc_Pela_Pesquisa_Pelo_Id_E_Pelas_Setas()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_Tipo_Bem)(Function(p) p.mnu_Cadastro_Tipo_Bem)
-            Dim lPoste = Tuc("P", "Poste")
-            Dim lCruzeta = Tuc("C", "Cruzeta")
+            Dim lPoste = Tela.Tuc("P", "Poste")
+            Dim lCruzeta = Tela.Tuc("C", "Cruzeta")
 
             lTela.btn_Localiza_Tuc.PerformClick()
             Tela.Escolher(lTela, 1)
@@ -82,7 +78,7 @@ Public Class TipoBemTest
     Public Sub J11_Tabelas_De_Atributos_Pela_Pesquisa_E_Ao_Carregar()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_Tipo_Bem)(Function(p) p.mnu_Cadastro_Tipo_Bem)
-            Dim lTuc = Tuc("T", "Tuc")
+            Dim lTuc = Tela.Tuc("T", "Tuc")
             Tela.Inserir("INSERT INTO mcpse_nss.tipo_bem (id_aneel, descricao, id_tuc, id_aneel_tuc, ds_tuc, tb_a2, tb_a6) VALUES ('B', 'Bem', " & lTuc & ", 'T', 'Tuc', 'fases', 'material')")
 
             lTela.btn_Localiza_Tabela_A3.PerformClick()

@@ -2,10 +2,6 @@ Public Class TucTest
 
     Private Const Salvo As String = "Registro salvo com sucesso."
 
-    Private Function Tuc(pCodigo As String, pDescricao As String, Optional pAtivo As Integer = 1) As Integer
-        Return Tela.Inserir("INSERT INTO mcpse_nss.tuc (id_aneel, descricao, ativo) VALUES ('" & pCodigo & "', '" & pDescricao & "', " & pAtivo & ")")
-    End Function
-
     Private Sub Em_Uso(pId_Tuc As Integer)
         Tela.Inserir("INSERT INTO mcpse_nss.tipo_bem (id_aneel, descricao, id_tuc, id_aneel_tuc, ds_tuc) VALUES ('B', 'Bem', " & pId_Tuc & ", 'T', 'Tuc')")
     End Sub
@@ -31,8 +27,8 @@ Public Class TucTest
     Public Sub J2_Editar_Grava_Bloqueia_Em_Uso_E_Reativa_Inativo()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_TUC)(Function(p) p.mnu_Cadastro_TUC)
-            Dim lId = Tuc("A1", "Antes")
-            Dim lInativo = Tuc("A2", "Inativo", 0)
+            Dim lId = Tela.Tuc("A1", "Antes")
+            Dim lInativo = Tela.Tuc("A2", "Inativo", 0)
 
             Tela.Digitar(lTela.txt_Id, lId)
             lTela.txt_Descricao.Text = "Depois"
@@ -55,7 +51,7 @@ Public Class TucTest
     Public Sub J3_Localizar_Pelo_Id_E_Navegar()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_TUC)(Function(p) p.mnu_Cadastro_TUC)
-            Dim lIds = {Tuc("A", "Primeiro"), Tuc("B", "Meio"), Tuc("C", "Ultimo")}
+            Dim lIds = {Tela.Tuc("A", "Primeiro"), Tela.Tuc("B", "Meio"), Tela.Tuc("C", "Ultimo")}
 
             Tela.Digitar(lTela.txt_Id, lIds(1))
             Assert.Equal("Meio", lTela.txt_Descricao.Text)
@@ -81,8 +77,8 @@ Public Class TucTest
     Public Sub J4_Pesquisa_Filtra_E_Carrega_A_Escolha()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_TUC)(Function(p) p.mnu_Cadastro_TUC)
-            Tuc("P1", "Poste")
-            Dim lId = Tuc("C1", "Cruzeta")
+            Tela.Tuc("P1", "Poste")
+            Dim lId = Tela.Tuc("C1", "Cruzeta")
 
             Tela.Tecla(lTela, Keys.Control Or Keys.L)
             Dim lPesquisa = Tela.Aberto(Of Frm_Pesquisa_Simples)(lTela)
@@ -108,8 +104,8 @@ Public Class TucTest
     Public Sub J5_Excluir_Apaga_Desativa_Em_Uso_E_Avisa_Inativo()
         Tela.Na_Tela(Sub()
             Dim lTela = Tela.Abrir(Of frm_Cadastro_TUC)(Function(p) p.mnu_Cadastro_TUC)
-            Dim lLivre = Tuc("L", "Livre")
-            Dim lUsado = Tuc("U", "Usado")
+            Dim lLivre = Tela.Tuc("L", "Livre")
+            Dim lUsado = Tela.Tuc("U", "Usado")
             Em_Uso(lUsado)
 
             Tela.Digitar(lTela.txt_Id, lLivre)
