@@ -24,9 +24,9 @@ Public Class Frm_Visualiza_Auditoria
 
         If Clas_MySQL.Query_Consult("SELECT `dt_cadastro`, `id_usuario`, `ds_usuario`, `data_hora_usuario` FROM `" & pSchema & "`.`" & pTabela & "` WHERE `id` = ?", ladoRst, True, True, {pId}) AndAlso ladoRst.RecordCount > 0 Then
             With ladoRst.Fields
-                lbl_Auditoria.Text = "Cadastrado em: " & Format(.Item("dt_cadastro").Value, "dd/MM/yyyy HH:mm:ss") & vbCrLf &
+                lbl_Auditoria.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Item("dt_cadastro").Value), CDate("1900-01-01"), .Item("dt_cadastro").Value), "dd/MM/yyyy HH:mm:ss") & vbCrLf &
                     "Usuário: " & .Item("id_usuario").Value.ToString & " - " & .Item("ds_usuario").Value.ToString & vbCrLf &
-                    "Última movimentação: " & Format(.Item("data_hora_usuario").Value, "dd/MM/yyyy HH:mm:ss")
+                    "Última movimentação: " & If(IsDBNull(.Item("data_hora_usuario").Value), "Não houve movimentação", Format(.Item("data_hora_usuario").Value, "dd/MM/yyyy HH:mm:ss"))
             End With
         Else
             lbl_Auditoria.Text = "Registro não encontrado."

@@ -81,6 +81,7 @@ Public Class frm_Cadastro_Dinamico
     Private Sub ss_Barra_Situacao_DoubleClick(sender As Object, e As EventArgs) Handles ss_Barra_Situacao.DoubleClick
         Dim frm As New Frm_Visualiza_Auditoria(Clas_Main.Integracao.BD_Mcpse_Nss, istrTabela, IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 0))
         frm.ShowDialog(Me)
+        frm.Dispose()
     End Sub
     ''' <summary>
     ''' KeyPreview is on, so these shortcuts reach the form before the focused control. PerformClick
@@ -299,6 +300,7 @@ Public Class frm_Cadastro_Dinamico
         Catch ex As Exception
             MessageBox.Show("Erro: " & ex.Message, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If Rst IsNot Nothing AndAlso Rst.State = 1 Then Rst.Close()
             Rst = Nothing
             ' Runs in Finally so the wait form always closes, even after an error.
             Aguarde.Close()

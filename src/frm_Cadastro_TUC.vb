@@ -116,6 +116,7 @@ Public Class frm_Cadastro_TUC
         ' A non-numeric id opens the audit view with id 0.
         With New Frm_Visualiza_Auditoria(Clas_Main.Integracao.BD_Mcpse_Nss, Clas_Mcpse.istrTabela_Tuc, IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 0))
             .ShowDialog(Me)
+            .Dispose()
         End With
     End Sub
 
@@ -364,7 +365,7 @@ Public Class frm_Cadastro_TUC
                             chk_Ativo.Checked = IIf(IIf(IsDBNull(.Fields("ativo").Value), 0, .Fields("ativo").Value) = 0, False, True)
 
                             ' Controla visual de dados
-                            tssl_Data_Cadastro.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Fields("dt_cadastro").Value), "1900-01-01", .Fields("dt_cadastro").Value), "dd/MM/yyyy")
+                            tssl_Data_Cadastro.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Fields("dt_cadastro").Value), CDate("1900-01-01"), .Fields("dt_cadastro").Value), "dd/MM/yyyy")
                             Usuario_Ultima_Movimentacao_Status_Label(tssl_Usuario_Data, adoRst)
                         Else
                             ' Somente se o botão do form for pesquisar registros
@@ -389,6 +390,7 @@ Public Class frm_Cadastro_TUC
             MessageBox.Show("Erro: " & ex.Message(), Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             ' Finally closes the wait form on both success and error.
+            If adoRst IsNot Nothing AndAlso adoRst.State = 1 Then adoRst.Close()
             adoRst = Nothing
             frmAguarde.Close()
             frmAguarde = Nothing

@@ -82,7 +82,9 @@ Public Class frm_Cadastro_Tipo_Bem
 
     Private Sub ss_Barra_Situacao_DoubleClick(sender As Object, e As EventArgs) Handles ss_Barra_Situacao.DoubleClick
         ' A non-numeric id opens the audit view for id 0.
-        Call New Falcon_Sup.Frm_Visualiza_Auditoria(Falcon_Sup.Clas_Main.Integracao.BD_Mcpse_Nss, Falcon_Dic.Clas_Mcpse.istrTabela_Tipo_Bem, IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 0)).ShowDialog(Me)
+        Using lfrmAuditoria As New Falcon_Sup.Frm_Visualiza_Auditoria(Falcon_Sup.Clas_Main.Integracao.BD_Mcpse_Nss, Falcon_Dic.Clas_Mcpse.istrTabela_Tipo_Bem, IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 0))
+            Call lfrmAuditoria.ShowDialog(Me)
+        End Using
     End Sub
 
     Public Sub btn_Localiza_Sub_Tabelas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Localiza_Tuc.Click
@@ -326,8 +328,8 @@ Public Class frm_Cadastro_Tipo_Bem
                             ' Any non-zero ativo counts as active. NULL counts as inactive.
                             Me.chk_Ativo.Checked = CBool(IIf(IIf(IsDBNull(.Fields("ativo").Value), 0, .Fields("ativo").Value) = 0, False, True))
 
-                            ' A NULL date falls back to the literal 1900-01-01 before formatting.
-                            Me.tssl_Data_Cadastro.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Fields("dt_cadastro").Value), "1900-01-01", .Fields("dt_cadastro").Value), "dd/MM/yyyy")
+                            ' A NULL date is shown as 01/01/1900.
+                            Me.tssl_Data_Cadastro.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Fields("dt_cadastro").Value), CDate("1900-01-01"), .Fields("dt_cadastro").Value), "dd/MM/yyyy")
                             Call modPrincipal.Usuario_Ultima_Movimentacao_Status_Label(Me.tssl_Usuario_Data, ladoRecordset)
                         Else
                             ' Only a direct lookup reports a missing id. Navigating past the first
@@ -350,6 +352,7 @@ Public Class frm_Cadastro_Tipo_Bem
         Catch ex As Exception
             MessageBox.Show("Erro: " & ex.Message, Falcon_Sup.Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
+            If ladoRecordset IsNot Nothing AndAlso ladoRecordset.State = 1 Then ladoRecordset.Close()
             ladoRecordset = Nothing
             lfrmAguarde.Close()
             lfrmAguarde = Nothing

@@ -27,10 +27,15 @@ Public Class TipoBemTest
             lTela.tsb_Pesquisar_Ultimo.PerformClick()
             Assert.Equal({lId, "TB", "Bem editado"}, {lTela.txt_Id.Text, lTela.txt_Id_Aneel.Text, lTela.txt_Descricao.Text})
             Assert.Equal({lTuc.ToString, "T1", "Poste"}, Caixas_Tuc(lTela))
-            Assert.Contains("tipo_bem - Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single)
+            Dim lJanelas As New List(Of Form)
+            Assert.Contains("tipo_bem - Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick"), lJanelas).Single)
+            Assert.True(lJanelas.Single.IsDisposed)
 
             Assert.Equal({"Deseja excluir o registro selecionado?", "Registro excluído com sucesso!"}, Tela.Responder(DialogResult.Yes, Sub() lTela.tsb_Excluir.PerformClick()))
             Assert.Equal(0L, Tela.Valor("SELECT COUNT(*) FROM mcpse_nss.tipo_bem"))
+
+            Tela.Digitar(lTela.txt_Id, Tela.Inserir("INSERT INTO mcpse_nss.tipo_bem (id_aneel, descricao, id_tuc, id_aneel_tuc, ds_tuc) VALUES ('SD', 'Sem data', " & lTuc & ", 'T1', 'Poste')"))
+            Assert.Equal("Cadastrado em: 01/01/1900", lTela.tssl_Data_Cadastro.Text)
         End Sub)
     End Sub
 

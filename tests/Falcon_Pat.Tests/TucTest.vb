@@ -55,6 +55,7 @@ Public Class TucTest
 
             Tela.Digitar(lTela.txt_Id, lIds(1))
             Assert.Equal("Meio", lTela.txt_Descricao.Text)
+            Assert.Equal("Cadastrado em: 01/01/1900", lTela.tssl_Data_Cadastro.Text)
             Assert.Equal({"Registro inválido, tente outro!"}, Tela.Responder(DialogResult.OK, Sub() Tela.Digitar(lTela.txt_Id, lIds(2) + 10)))
             Assert.Equal("0", lTela.txt_Id.Text)
             Assert.Equal("", lTela.txt_Descricao.Text)
@@ -131,10 +132,18 @@ Public Class TucTest
             lTela.txt_Descricao.Text = "Auditada"
             Tela.Responder(DialogResult.OK, Sub() lTela.tsb_Salvar.PerformClick())
 
-            Dim lAuditoria = Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single
+            Dim lJanelas As New List(Of Form)
+            Dim lAuditoria = Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick"), lJanelas).Single
             Assert.Contains("Código: " & lTela.txt_Id.Text, lAuditoria)
             Assert.Contains("Cadastrado em: " & Format(Now, "dd/MM/yyyy"), lAuditoria)
             Assert.Contains("Usuário: 0 - " & Environment.UserName, lAuditoria)
+            Assert.True(lJanelas.Single.IsDisposed)
+
+            ' Uma linha gravada fora da tela, sem datas.
+            Tela.Digitar(lTela.txt_Id, Tela.Tuc("SD", "Sem datas"))
+            lAuditoria = Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single
+            Assert.Contains("Cadastrado em: 01/01/1900", lAuditoria)
+            Assert.Contains("Última movimentação: Não houve movimentação", lAuditoria)
         End Sub)
     End Sub
 
