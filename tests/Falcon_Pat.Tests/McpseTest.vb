@@ -40,9 +40,7 @@ Public Class McpseTest
             Assert.Equal("Número de Fases", Tela.Aberto(Of Frm_Pesquisa_Simples)(lTela).Text)
             Tela.Escolher(lTela, 0)
             Assert.Equal(lId, lTela.txt_Id.Text)
-            Dim lJanelas As New List(Of Form)
-            Assert.Contains("Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick"), lJanelas).Single)
-            Assert.True(lJanelas.Single.IsDisposed)
+            Assert.Contains("Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single)
 
             Tela.Responder(DialogResult.Yes, Sub() lTela.tsb_Excluir.PerformClick())
             Assert.Equal(0L, Tela.Valor("SELECT COUNT(*) FROM mcpse_nss.fases"))

@@ -94,16 +94,15 @@ Module Tela
 
     ''' <summary>
     ''' Roda pAcao respondendo pResposta a cada janela modal (caixa de mensagem ou diálogo) que ela
-    ''' abrir; devolve o texto de cada uma, e guarda as janelas em pJanelas, quando dada.
+    ''' abrir; devolve o texto de cada uma.
     ''' </summary>
-    Function Responder(pResposta As DialogResult, pAcao As Action, Optional pJanelas As List(Of Form) = Nothing) As List(Of String)
+    Function Responder(pResposta As DialogResult, pAcao As Action) As List(Of String)
         Dim lTextos As New List(Of String)
         Dim lTimer As New Timer With {.Interval = 50}
         AddHandler lTimer.Tick, Sub()
                                     For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToList
                                         If lForm.Modal AndAlso lForm.Visible AndAlso lForm.DialogResult = DialogResult.None Then
                                             lTextos.Add(Texto(lForm))
-                                            pJanelas?.Add(lForm)
                                             lForm.DialogResult = pResposta
                                         End If
                                     Next

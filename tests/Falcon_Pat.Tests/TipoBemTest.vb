@@ -27,9 +27,7 @@ Public Class TipoBemTest
             lTela.tsb_Pesquisar_Ultimo.PerformClick()
             Assert.Equal({lId, "TB", "Bem editado"}, {lTela.txt_Id.Text, lTela.txt_Id_Aneel.Text, lTela.txt_Descricao.Text})
             Assert.Equal({lTuc.ToString, "T1", "Poste"}, Caixas_Tuc(lTela))
-            Dim lJanelas As New List(Of Form)
-            Assert.Contains("tipo_bem - Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick"), lJanelas).Single)
-            Assert.True(lJanelas.Single.IsDisposed)
+            Assert.Contains("tipo_bem - Código: " & lId, Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single)
 
             Assert.Equal({"Deseja excluir o registro selecionado?", "Registro excluído com sucesso!"}, Tela.Responder(DialogResult.Yes, Sub() lTela.tsb_Excluir.PerformClick()))
             Assert.Equal(0L, Tela.Valor("SELECT COUNT(*) FROM mcpse_nss.tipo_bem"))

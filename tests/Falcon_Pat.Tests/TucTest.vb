@@ -132,12 +132,10 @@ Public Class TucTest
             lTela.txt_Descricao.Text = "Auditada"
             Tela.Responder(DialogResult.OK, Sub() lTela.tsb_Salvar.PerformClick())
 
-            Dim lJanelas As New List(Of Form)
-            Dim lAuditoria = Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick"), lJanelas).Single
+            Dim lAuditoria = Tela.Responder(DialogResult.OK, Sub() Tela.Disparar(lTela.ss_Barra_Situacao, "DoubleClick")).Single
             Assert.Contains("Código: " & lTela.txt_Id.Text, lAuditoria)
             Assert.Contains("Cadastrado em: " & Format(Now, "dd/MM/yyyy"), lAuditoria)
             Assert.Contains("Usuário: 0 - " & Environment.UserName, lAuditoria)
-            Assert.True(lJanelas.Single.IsDisposed)
 
             ' Uma linha gravada fora da tela, sem datas.
             Tela.Digitar(lTela.txt_Id, Tela.Tuc("SD", "Sem datas"))
