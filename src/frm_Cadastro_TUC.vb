@@ -86,10 +86,9 @@ Public Class frm_Cadastro_TUC
 
     Private Sub tsb_Pesquisar_Click(sender As Object, e As EventArgs) Handles _
             tsb_Pesquisar.Click, tsb_Pesquisar_Proximo.Click, tsb_Pesquisar_Anterior.Click, tsb_Pesquisar_Primeiro.Click, tsb_Pesquisar_Ultimo.Click
-        Dim named = sender.Name
         ' Dispatch is by control Name, so renaming a button silently drops its branch. When txt_Id
         ' is not numeric, Next starts from 0 and Previous from 1.
-        If named = "tsb_Pesquisar" Then
+        If sender.Name = "tsb_Pesquisar" Then
             ' Chama form de pesquisa para facilitar na hora de localizar um registro
             ' Normalmente neste botão poderá ser usada query's com JOIN de tabelas,
             ' visto que quando o usuário clicar nele está querendo encontrar um registro
@@ -97,16 +96,16 @@ Public Class frm_Cadastro_TUC
             ' uso de JOIN de tabelas, porém como no cadastro não podemos usar JOIN, fica vago
             ' o uso desta caracteristica nas propriedades passadas para formulário.
             Call Clas_Pesquisa.Pesquisar_Tabela_Dinamico(Me, "Localizar", Clas_Main.Integracao.BD_Falcon, Clas_Main.Integracao.BD_Mcpse_Nss, Clas_Mcpse.istrTabela_Tuc, "", "", Nothing)
-        ElseIf named = "tsb_Pesquisar_Proximo" Then
+        ElseIf sender.Name = "tsb_Pesquisar_Proximo" Then
             ' Pesquisa em modo próximo
             Localizar(IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 0), "Next")
-        ElseIf named = "tsb_Pesquisar_Anterior" Then
+        ElseIf sender.Name = "tsb_Pesquisar_Anterior" Then
             ' Pesquisa em modo anterior
             Localizar(IIf(IsNumeric(txt_Id.Text), txt_Id.Text, 1), "Previous")
-        ElseIf named = "tsb_Pesquisar_Primeiro" Then
+        ElseIf sender.Name = "tsb_Pesquisar_Primeiro" Then
             ' Pesquisa em modo primeiro
             Localizar(0, "First")
-        ElseIf named = "tsb_Pesquisar_Ultimo" Then
+        ElseIf sender.Name = "tsb_Pesquisar_Ultimo" Then
             ' Pesquisa em modo último
             Localizar(0, "Last")
         End If

@@ -95,7 +95,7 @@ Public Class frm_Cadastro_Tipo_Bem
         Call modPadPesq.btn_Cadastro_Sub_Tabelas_Click(Me, sender)
     End Sub
 
-    Private Sub btn_Reg_Navega_Distribuidora_Click(ByVal sender As System.Object, e As EventArgs) Handles btn_Reg_Ult_Tuc.Click, btn_Reg_Pri_Tuc.Click, btn_Reg_Prox_Tuc.Click, btn_Reg_Ant_Tuc.Click
+    Private Sub btn_Reg_Navega_Sub_Tabelas_Click(ByVal sender As System.Object, e As EventArgs) Handles btn_Reg_Ult_Tuc.Click, btn_Reg_Pri_Tuc.Click, btn_Reg_Prox_Tuc.Click, btn_Reg_Ant_Tuc.Click
         ' The three tuc boxes must stay in the order id, code, description.
         Call Falcon_Dic.Clas_Mcpse.btn_Reg_Navega_Sub_Tabelas_Click(sender, New Control() {txt_Id_Tuc, txt_Id_Aneel_Tuc, txt_Ds_Tuc}, "")
     End Sub

@@ -29,13 +29,13 @@ Module modPrincipal
         ' **************************************************************
 
         'Regras de Ativação dos Botões
-        Dim Ali_Pesquisar As Boolean = True   'Botão Pesquisar
+        Dim lbln_Pesquisar As Boolean = True   'Botão Pesquisar
         ' Everything starts enabled, so an unlisted rule leaves all buttons on.
-        Dim Ali_Novo As Boolean = True        'Botão Novo
-        Dim Ali_Salvar As Boolean = True     'Botão Salvar
-        Dim Ali_Excluir As Boolean = True      'Botão Excluir
-        Dim Ali_Fechar As Boolean = True      'Botão Fechar
-        Dim Ali_Codigo_Numerico As Boolean = True      'Campo Código
+        Dim lbln_Novo As Boolean = True        'Botão Novo
+        Dim lbln_Salvar As Boolean = True     'Botão Salvar
+        Dim lbln_Excluir As Boolean = True      'Botão Excluir
+        Dim lbln_Fechar As Boolean = True      'Botão Fechar
+        Dim lbln_Codigo_Numerico As Boolean = True      'Campo Código
 
 
         'DEFINIÇÃO DAS REGRSA PARA ATIVAÇÃO DOS BOTÕES
@@ -49,13 +49,13 @@ Module modPrincipal
                 ptxt_Id.Text = 0
 
                 'NOVO
-                Ali_Salvar = (ptsb_Novo.Text = "&Novo")
-                Ali_Excluir = False
+                lbln_Salvar = (ptsb_Novo.Text = "&Novo")
+                lbln_Excluir = False
                 ' While a new record is open, Search, Close and the Id field stay disabled until
                 ' Cancel is pressed.
-                Ali_Pesquisar = ptsb_Novo.Text = "&Cancelar"
-                Ali_Fechar = ptsb_Novo.Text = "&Cancelar"
-                Ali_Codigo_Numerico = ptsb_Novo.Text = "&Cancelar"
+                lbln_Pesquisar = ptsb_Novo.Text = "&Cancelar"
+                lbln_Fechar = ptsb_Novo.Text = "&Cancelar"
+                lbln_Codigo_Numerico = ptsb_Novo.Text = "&Cancelar"
                 ' The image is chosen from the old caption, so it must be set before the caption
                 ' toggles between Novo and Cancelar.
                 ptsb_Novo.Image = IIf(ptsb_Novo.Text = "&Novo", My.Resources.remove, My.Resources.add)
@@ -71,8 +71,8 @@ Module modPrincipal
                 ptxt_Id.Text = 0
 
                 'EXCLUSÃO
-                Ali_Salvar = False
-                Ali_Excluir = False
+                lbln_Salvar = False
+                lbln_Excluir = False
 
             Case "Salvar"
                 ptsb_Novo.Image = My.Resources.add
@@ -83,18 +83,18 @@ Module modPrincipal
             Case "Pesquisar"
                 ' A blank or non-numeric Id counts as 0, so Save and Delete are enabled only for
                 ' an Id above 0.
-                Ali_Salvar = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
-                Ali_Excluir = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
+                lbln_Salvar = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
+                lbln_Excluir = IIf(IsNumeric(ptxt_Id.Text), ptxt_Id.Text, 0) > 0
 
         End Select
 
         'Ativação dos Botões
-        ptxt_Id.Enabled = IIf(Ali_Codigo_Numerico, (ptxt_Id.Text.Length > 0), Ali_Codigo_Numerico)
-        ptsb_Novo.Enabled = Ali_Novo
-        ptsb_Salvar.Enabled = Ali_Salvar
-        ptsb_Excluir.Enabled = Ali_Excluir
-        ptsb_Pesquisar.Enabled = Ali_Pesquisar
-        ptsb_Fechar.Enabled = Ali_Fechar
+        ptxt_Id.Enabled = IIf(lbln_Codigo_Numerico, (ptxt_Id.Text.Length > 0), lbln_Codigo_Numerico)
+        ptsb_Novo.Enabled = lbln_Novo
+        ptsb_Salvar.Enabled = lbln_Salvar
+        ptsb_Excluir.Enabled = lbln_Excluir
+        ptsb_Pesquisar.Enabled = lbln_Pesquisar
+        ptsb_Fechar.Enabled = lbln_Fechar
 
     End Sub
 
