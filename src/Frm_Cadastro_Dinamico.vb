@@ -6,7 +6,7 @@ Public Class frm_Cadastro_Dinamico
     ''' Holds the code that was in txt_Id when it got focus. LostFocus compares against it so the
     ''' record is reloaded only when the code actually changed.
     ''' </summary>
-    Dim idbl_Ctrl_Ids As Double = CDbl(0)
+    Dim idbl_Ctrl_Ids As Double = 0
     Dim istrMetodo_Elimina_Form_Lista As String = ""
     Dim istrTabela As String = ""
     ''' <summary>
@@ -45,7 +45,7 @@ Public Class frm_Cadastro_Dinamico
     Private Sub tsb_Novo_Click(sender As Object, e As EventArgs) Handles tsb_Novo.Click
         modPrincipal.Regras_Botoes_Cadastro_Padrao(Me, "Novo", Me.tsb_Novo, Me.tsb_Salvar, Me.tsb_Excluir, Me.tsb_Pesquisar, Me.tsb_Fechar, Me.txt_Id, Me.chk_Ativo)
         ' The mnemonic "&" is stripped so that "&Novo" compares equal to "Novo".
-        If CObj(sender.Text).replace("&", "") <> "Novo" Then
+        If sender.Text.replace("&", "") <> "Novo" Then
             If txt_Id_Aneel.Enabled = True Then
                 txt_Id_Aneel.Focus()
             End If
@@ -187,7 +187,7 @@ Public Class frm_Cadastro_Dinamico
             ' ROLLBACK is issued only when the ADODB connection reports a provider error. Other
             ' exceptions just show their message.
             If Clas_MySQL.Adodb_Connection.Errors.Count > 0 Then
-                MessageBox.Show("Erro: " & CObj(Clas_MySQL.Adodb_Connection.Errors.Item(Clas_MySQL.Adodb_Connection.Errors.Count - 1).Description).ToString, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Erro: " & Clas_MySQL.Adodb_Connection.Errors.Item(Clas_MySQL.Adodb_Connection.Errors.Count - 1).Description.ToString, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Clas_MySQL.Adodb_Connection.Execute("ROLLBACK")
             Else
                 MessageBox.Show("Erro: " & ex.Message, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -231,7 +231,7 @@ Public Class frm_Cadastro_Dinamico
             End If
         Catch ex As Exception
             If Clas_MySQL.Adodb_Connection.Errors.Count > 0 Then
-                MessageBox.Show("Erro: " & CObj(Clas_MySQL.Adodb_Connection.Errors.Item(Clas_MySQL.Adodb_Connection.Errors.Count - 1).Description).ToString, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Erro: " & Clas_MySQL.Adodb_Connection.Errors.Item(Clas_MySQL.Adodb_Connection.Errors.Count - 1).Description.ToString, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Clas_MySQL.Adodb_Connection.Execute("ROLLBACK")
             Else
                 MessageBox.Show("Erro: " & ex.Message, Clas_Main.Default_MessageBox_System, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -320,7 +320,7 @@ Public Class frm_Cadastro_Dinamico
     End Sub
     Private Sub txt_Id_GotFocus(sender As Object, e As System.EventArgs) Handles txt_Id.GotFocus
         sender.SelectAll()
-        idbl_Ctrl_Ids = CDbl(IIf(IsNumeric(sender.Text), sender.Text, 0))
+        idbl_Ctrl_Ids = IIf(IsNumeric(sender.Text), sender.Text, 0)
     End Sub
     Private Sub txt_Id_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txt_Id.KeyPress
         Mod_Head.Integer_Only(e.KeyChar, ControlChars.NullChar)

@@ -227,7 +227,7 @@ Public Class frm_Cadastro_TUC
                     End If
                 Else
                     ' Apresenta mensagem, caso registro esteja desativado
-                    If MessageBox.Show("Este registro está desativado." & Chr(13) & Chr(10) & "Deseja reativar este registro?", Clas_Main.Default_MessageBox_System, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+                    If MessageBox.Show("Este registro está desativado." & vbCrLf & "Deseja reativar este registro?", Clas_Main.Default_MessageBox_System, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                         'ao usuário validar o registro, o mesmo é reativado.
                         Clas_MySQL.Adodb_Connection.Execute("START TRANSACTION")
                         ' Reactivation only sets `ativo` = 1. Any edits typed into the other
@@ -289,7 +289,7 @@ Public Class frm_Cadastro_TUC
                     ' Deactivation is offered only while the record is still active. Otherwise the
                     ' user is told it is already inactive.
                     If Clas_Main.VerificaRegistroTabela("`id`", Clas_Main.Integracao.BD_Mcpse_Nss & "." & Clas_Mcpse.istrTabela_Tuc, "`id` = " & CType(txt_Id.Text, Double) & " AND `ativo` = 1") = True Then
-                        If MessageBox.Show("Não será possível excluir este registro, pois existe movimentação." & Chr(13) & Chr(10) & "Deseja desativar este registro?", Clas_Main.Default_MessageBox_System, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
+                        If MessageBox.Show("Não será possível excluir este registro, pois existe movimentação." & vbCrLf & "Deseja desativar este registro?", Clas_Main.Default_MessageBox_System, MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = System.Windows.Forms.DialogResult.Yes Then
                             Clas_MySQL.Adodb_Connection.Execute("START TRANSACTION")
                             strSQL = "UPDATE " & Clas_Main.Integracao.BD_Mcpse_Nss & "." & Clas_Mcpse.istrTabela_Tuc & " SET `ativo` = 0 WHERE `id` = " & CType(txt_Id.Text, Double)
                             Clas_MySQL.Adodb_Connection.Execute(strSQL)

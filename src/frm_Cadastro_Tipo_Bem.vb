@@ -326,7 +326,7 @@ Public Class frm_Cadastro_Tipo_Bem
                             Me.txt_Descritivo_Tabela_A6.Text = Falcon_Sup.Clas_Main.Get_Table_Comment(txt_Nome_Tabela_A6.Text, Falcon_Sup.Clas_Main.Integracao.BD_Mcpse_Nss)
 
                             ' Any non-zero ativo counts as active. NULL counts as inactive.
-                            Me.chk_Ativo.Checked = CBool(IIf(IIf(IsDBNull(.Fields("ativo").Value), 0, .Fields("ativo").Value) = 0, False, True))
+                            Me.chk_Ativo.Checked = IIf(IIf(IsDBNull(.Fields("ativo").Value), 0, .Fields("ativo").Value) = 0, False, True)
 
                             ' A NULL date is shown as 01/01/1900.
                             Me.tssl_Data_Cadastro.Text = "Cadastrado em: " & Format(IIf(IsDBNull(.Fields("dt_cadastro").Value), CDate("1900-01-01"), .Fields("dt_cadastro").Value), "dd/MM/yyyy")
@@ -393,11 +393,11 @@ Public Class frm_Cadastro_Tipo_Bem
     Private Sub txt_Id_GotFocus(sender As Object, e As EventArgs) Handles txt_Id.GotFocus, txt_Id_Tuc.GotFocus
         sender.SelectAll()
         ' Captures the id on entry for the change test in the LostFocus handlers.
-        idbl_Ctrl_Ids = CDbl(IIf(IsNumeric(sender.Text), sender.Text, 0))
+        idbl_Ctrl_Ids = IIf(IsNumeric(sender.Text), sender.Text, 0)
     End Sub
 
     Private Sub txt_Id_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txt_Id.KeyPress, txt_Id_Tuc.KeyPress
-        Call Falcon_Sup.Mod_Head.Integer_Only(e.KeyChar, ChrW(0))
+        Call Falcon_Sup.Mod_Head.Integer_Only(e.KeyChar, ControlChars.NullChar)
     End Sub
 
     Private Sub txt_Id_Sub_Tabelas_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_Id_Tuc.KeyDown
@@ -411,8 +411,7 @@ Public Class frm_Cadastro_Tipo_Bem
             ' lbtn_Botao stays Nothing.
             lctls_Controls = Me.Controls.Find(sender.Name.ToString.Replace(Falcon_Dic.Clas_Objetos.CO_TextBox_Id, Falcon_Dic.Clas_Objetos.CO_Button_Search), True)
             For Each lobjControle As Control In lctls_Controls
-                Dim lbtnControle As Button = DirectCast(lobjControle, Button)
-                If TypeOf lbtnControle Is Button Then lbtn_Botao = lbtnControle
+                If TypeOf lobjControle Is Button Then lbtn_Botao = DirectCast(lobjControle, Button)
             Next
             ' CallByName binds late, so the target method must be Public and exist under that
             ' exact name, or this fails only when F3 is pressed.

@@ -40,7 +40,7 @@ Module modPrincipal
 
         'DEFINIÇÃO DAS REGRSA PARA ATIVAÇÃO DOS BOTÕES
         Select Case pstr_Regra
-            Case ("Novo")
+            Case "Novo"
                 'Limpeza do Formulário
                 Form_Clear(pfrm_Owner)
 
@@ -120,7 +120,7 @@ Module modPrincipal
                 ptssl_Usuario_Data.Text = "Não houve movimentação"
             Else
                 ptssl_Usuario_Data.Text = "Usuário: " & IIf(IsDBNull(.Fields!ds_usuario.Value), "", .Fields!ds_usuario.Value) & " "
-                ptssl_Usuario_Data.Text &= "Data/Hora: " & Format(IIf(IsDBNull(.Fields!data_hora_usuario.Value), "1900-01-01 00:00:00", .Fields!data_hora_usuario.Value), "dd/MM/yyyy HH:mm:ss")
+                ptssl_Usuario_Data.Text &= "Data/Hora: " & Format(.Fields!data_hora_usuario.Value, "dd/MM/yyyy HH:mm:ss")
             End If
 
         End With
