@@ -60,8 +60,8 @@ Public Class frm_Cadastro_TUC
         'Travando botões para cadastro
         Regras_Botoes_Cadastro_Padrao(Me, "Novo", tsb_Novo, tsb_Salvar, tsb_Excluir, tsb_Pesquisar, tsb_Fechar, txt_Id, chk_Ativo)
 
-        ' Ctrl+N reaches here through PerformClick with tsb_Novo as sender, so focus goes to
-        ' txt_Id. Any other sender sends focus to txt_Id_Aneel.
+        ' The rules call has just toggled the caption: "Cancelar" (a new record) sends focus to
+        ' txt_Id_Aneel, "Novo" (the new record cancelled) to txt_Id.
         If sender.Text.replace("&", "") <> "Novo" Then
             ' Direcionando o foco para determinado controle
             If txt_Id_Aneel.Enabled = True Then
@@ -92,7 +92,7 @@ Public Class frm_Cadastro_TUC
             ' Chama form de pesquisa para facilitar na hora de localizar um registro
             ' Normalmente neste botão poderá ser usada query's com JOIN de tabelas,
             ' visto que quando o usuário clicar nele está querendo encontrar um registro
-            ' com alguns parametros passados por ele e para isso pode(râ) ser necessário o
+            ' com alguns parametros passados por ele e para isso pode(rá) ser necessário o
             ' uso de JOIN de tabelas, porém como no cadastro não podemos usar JOIN, fica vago
             ' o uso desta caracteristica nas propriedades passadas para formulário.
             Call Clas_Pesquisa.Pesquisar_Tabela_Dinamico(Me, "Localizar", Clas_Main.Integracao.BD_Falcon, Clas_Main.Integracao.BD_Mcpse_Nss, Clas_Mcpse.istrTabela_Tuc, "", "", Nothing)

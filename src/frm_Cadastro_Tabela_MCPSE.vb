@@ -8,7 +8,7 @@ Public Class frm_Cadastro_Tabela_MCPSE
     ''' <summary>
     ''' Left empty, the owner is never notified on close.
     ''' </summary>
-    Dim istrMetodo_Elimina_Form_Lista As String = "" 'Método que worker do objeto qe chamou o form que deve ser chamado no evento Closing
+    Dim istrMetodo_Elimina_Form_Lista As String = "" 'Método do objeto que chamou o form, que deve ser chamado no evento Closing
 
 #End Region
 

@@ -38,7 +38,7 @@ Module modPrincipal
         Dim lbln_Codigo_Numerico As Boolean = True      'Campo Código
 
 
-        'DEFINIÇÃO DAS REGRSA PARA ATIVAÇÃO DOS BOTÕES
+        'DEFINIÇÃO DAS REGRAS PARA ATIVAÇÃO DOS BOTÕES
         Select Case pstr_Regra
             Case "Novo"
                 'Limpeza do Formulário
